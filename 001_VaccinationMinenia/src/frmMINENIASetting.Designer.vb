@@ -26,9 +26,9 @@ Partial Class frmMINENIASetting
     Me.cmdCancle = New System.Windows.Forms.Button
     Me.cmdSave = New System.Windows.Forms.Button
     Me.GroupBox1 = New System.Windows.Forms.GroupBox
-    Me.txtPort = New WakoTextBoxEx.WakoTextBoxEx
+    Me.txtPort = New alraTor.AlraTor.AlraTor
     Me.Label2 = New System.Windows.Forms.Label
-    Me.txtIPAddress = New WakoTextBoxEx.WakoTextBoxEx
+    Me.txtIPAddress = New alraTor.AlraTor.AlraTor
     Me.Label1 = New System.Windows.Forms.Label
     Me.GroupBox1.SuspendLayout()
     Me.SuspendLayout()
@@ -131,8 +131,8 @@ Partial Class frmMINENIASetting
   Friend WithEvents cmdCancle As System.Windows.Forms.Button
   Friend WithEvents cmdSave As System.Windows.Forms.Button
   Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
-  Friend WithEvents txtPort As WakoTextBoxEx.WakoTextBoxEx
+  Friend WithEvents txtPort As alraTor.AlraTor.AlraTor
   Friend WithEvents Label2 As System.Windows.Forms.Label
-  Friend WithEvents txtIPAddress As WakoTextBoxEx.WakoTextBoxEx
+  Friend WithEvents txtIPAddress As alraTor.AlraTor.AlraTor
   Friend WithEvents Label1 As System.Windows.Forms.Label
 End Class
