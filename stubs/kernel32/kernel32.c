@@ -72,13 +72,13 @@ unsigned int GetPrivateProfileStringA(const char *app, const char *key, const ch
                                       char *ret, unsigned int size, const char *file)
 {
     long len;
-    char *buf = read_all(file, &len), *line, *next, *val, tmp[4096];
+    char *buf, *line, *next, *val, tmp[4096];
     const char *found = NULL;
     int in = 0, match;
     size_t n;
 
     if (!ret || size == 0) return 0;
-    if (buf) {
+    if ((buf = read_all(file, &len))) {
         for (line = buf; line && !found; line = next) {
             next = strchr(line, '\n');
             if (next) *next++ = '\0';
