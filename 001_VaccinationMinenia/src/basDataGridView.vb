@@ -24,7 +24,7 @@ Public Module basDataGridView
     '備考          :  なし
     '==============================================================================
     Public Function SetColInfo(ByVal objDgv As DataGridView) As Integer
-        Dim WidthStream As StreamReader
+        Dim WidthStream As StreamReader = Nothing
         Dim WidthDeserializer As XmlSerializer
         Dim ColWidths As ColWidths
         Dim strFile As String
@@ -52,10 +52,11 @@ Public Module basDataGridView
                 objDgv.Columns.Item(i).DisplayIndex = ColWidths.DisplayIndex(i)
             Next
 
-            If WidthStream IsNot Nothing Then WidthStream.Close()
         Catch exp As Exception
             ' Any read, parse or index failure returns -1.
             SetColInfo = -1
+        Finally
+            If WidthStream IsNot Nothing Then WidthStream.Close()
         End Try
 
     End Function

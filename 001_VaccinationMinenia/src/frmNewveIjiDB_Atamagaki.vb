@@ -1,8 +1,8 @@
 Option Explicit On
 Imports System.Net.Sockets
 ''' <summary>
-''' Runs one patient query against the MINENIA server on load over a text TCP protocol, then closes
-''' itself.
+''' Runs one patient query against the MINENIA server once shown, over a text TCP protocol, then
+''' closes itself.
 ''' </summary>
 Public Class frmNewveIjiDB_Atamagaki
   Dim objNetStream As NetworkStream       ' ネットワークストリーム
@@ -32,9 +32,10 @@ Public Class frmNewveIjiDB_Atamagaki
   End Sub
 
   ''' <summary>
-  ''' Starting from load means the form needs no user input and closes when cmdStart_Click returns.
+  ''' Starting once shown means the form needs no user input and closes when cmdStart_Click returns;
+  ''' during Load the button is not yet visible and PerformClick would do nothing.
   ''' </summary>
-  Private Sub frmNewveIjiDB_Atamagaki_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+  Private Sub frmNewveIjiDB_Atamagaki_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
     'ソフトアイコンの設定
     Me.Icon = frmMain.Icon
     '起動後開始ボタンの処理を行う
@@ -141,6 +142,7 @@ Public Class frmNewveIjiDB_Atamagaki
                     Exit While
                   ElseIf strReceiveData = "000012" + ":" + "NEXT" + ";" Then
                     ' 次への合図の場合
+                    strReceiveData = ""
                   ElseIf strReceiveData = "000015" + ":" + "SAK_INT" + ";" Then
                     ' 所定外のレコードがあった場合
                     strReceiveData = ""
@@ -155,6 +157,9 @@ Public Class frmNewveIjiDB_Atamagaki
                     MessageBox.Show("何らかのエラーが発生しました。" + strReceiveData, "確認", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
                     strReceiveData = ""
                     Exit While
+                  ElseIf objTcpClient.Client.Poll(0, SelectMode.SelectRead) AndAlso objTcpClient.Available = 0 Then
+                    ' 何も届かないまま相手が切断した場合（END もエラーも来ない）
+                    Throw New System.IO.IOException("MINENIAとの接続が切断されました。")
                   End If
                   ' 一度停止
                   System.Threading.Thread.Sleep(500)
@@ -186,8 +191,8 @@ Public Class frmNewveIjiDB_Atamagaki
     Dim lngwLen As Integer = 0
     Try
       ' Fields are code, kana, name, birth date, sex; the first 15 characters of field 0 are
-      ' skipped. A date "2001. 3. 5" becomes "2001/03/05". On a short record, fields set before
-      ' the failure keep their new values.
+      ' skipped. A date "2001. 3. 5" becomes "2001/03/05". A short record clears all five fields,
+      ' so no field keeps an earlier record's value.
       strMC_Data = Split(strwData, ",", , CompareMethod.Binary)
       lngwLen = strMC_Data(0).Length
       strMC_PatientCode = strMC_Data(0).Substring(15, lngwLen - 15).Trim
@@ -198,6 +203,11 @@ Public Class frmNewveIjiDB_Atamagaki
       ' yyyy/mm/dd形式にする
       strMC_PatientBirthday = strwSUB.Replace(" ", "0")
     Catch ex As Exception
+      strMC_PatientCode = ""
+      strMC_PatientKana = ""
+      strMC_PatientName = ""
+      strMC_PatientSex = ""
+      strMC_PatientBirthday = ""
     End Try
   End Sub
 End Class

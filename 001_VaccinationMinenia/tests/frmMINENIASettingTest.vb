@@ -24,6 +24,21 @@ Public Class frmMINENIASettingTest
     End Sub
 
     <Fact>
+    Public Sub Save_NonNumericPort_ShowsMessageAndStoresNothing()
+        File.Delete(basMINENIATest.IniPath)
+
+        Using frm As New frmMINENIASetting
+            frm.Show()
+            frm.txtIPAddress.Text = "localhost"
+            frm.txtPort.Text = "90x4"
+            Assert.Equal({"入力チェック"}, frmMainTest.CloseMessages(AddressOf frm.cmdSave.PerformClick))
+            Assert.True(frm.Visible)
+        End Using
+
+        Assert.False(File.Exists(basMINENIATest.IniPath))
+    End Sub
+
+    <Fact>
     Public Sub Cancel_ClosesWithoutStoring()
         File.Delete(basMINENIATest.IniPath)
         strHostAddress = "127.0.0.1"
