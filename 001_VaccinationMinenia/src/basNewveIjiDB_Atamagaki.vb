@@ -10,6 +10,17 @@ Module basNewveIjiDB_Atamagaki
     ''' </summary>
     Public strMC_Data(100) As String
 
+    '==============================================================================
+    'メソット名    :  Clear_Kanjya()
+    '機能          :  取得した患者情報の消去
+    '==============================================================================
+    Public Sub Clear_Kanjya()
+        strMC_PatientCode = ""
+        strMC_PatientKana = ""
+        strMC_PatientName = ""
+        strMC_PatientSex = ""
+        strMC_PatientBirthday = ""
+    End Sub
 
     '==============================================================================
     'メソット名    :  Create_SQL_Kanjya_ID(strWCode As String) As String

@@ -22,11 +22,7 @@ Public Class frmMain
   Private Sub cmdGet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdGet.Click
     '検索キーの設定と前回の取得結果の消去
     strGetKanjyaCode = txtKanjyaCode.Text
-    strMC_PatientCode = ""
-    strMC_PatientKana = ""
-    strMC_PatientName = ""
-    strMC_PatientSex = ""
-    strMC_PatientBirthday = ""
+    Call Clear_Kanjya()
 
     'MINENIAから取得
     Using frm As New frmNewveIjiDB_Atamagaki

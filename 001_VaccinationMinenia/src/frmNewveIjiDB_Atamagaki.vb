@@ -203,11 +203,7 @@ Public Class frmNewveIjiDB_Atamagaki
       ' yyyy/mm/dd形式にする
       strMC_PatientBirthday = strwSUB.Replace(" ", "0")
     Catch ex As Exception
-      strMC_PatientCode = ""
-      strMC_PatientKana = ""
-      strMC_PatientName = ""
-      strMC_PatientSex = ""
-      strMC_PatientBirthday = ""
+      Call Clear_Kanjya()
     End Try
   End Sub
 End Class
