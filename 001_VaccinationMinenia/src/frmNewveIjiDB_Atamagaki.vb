@@ -23,7 +23,7 @@ Public Class frmNewveIjiDB_Atamagaki
       ' error here is ignored so closing goes ahead.
       If objTcpClient.Connected = True Then
         '通信中の場合
-        Dim sendBytes As Byte() = System.Text.Encoding.Default.GetBytes("000011" + ":" + "END" + ";")
+        Dim sendBytes As Byte() = System.Text.Encoding.Default.GetBytes(mcIjiDBEND)
         objNetStream.Write(sendBytes, 0, sendBytes.Length)
         objTcpClient.Close()
       End If
@@ -101,20 +101,20 @@ Public Class frmNewveIjiDB_Atamagaki
                   Call Set_Data(strReceiveData)
                   ' 次行をもらう場合
                   strReceiveData = ""
-                  sendBytes = System.Text.Encoding.Default.GetBytes("000012" + ":" + "NEXT" + ";")
+                  sendBytes = System.Text.Encoding.Default.GetBytes(mcIjiDBNEXT)
                   .Write(sendBytes, 0, sendBytes.Length)
                   ' 一度停止
                   System.Threading.Thread.Sleep(500)
                 Else
                   ' Replies of 20 characters or fewer are control messages and must match exactly;
                   ' the server's END is echoed back before closing.
-                  If strReceiveData = "000011" + ":" + "END" + ";" Then
+                  If strReceiveData = mcIjiDBEND Then
                     strReceiveData = ""
-                    sendBytes = System.Text.Encoding.Default.GetBytes("000011" + ":" + "END" + ";")
+                    sendBytes = System.Text.Encoding.Default.GetBytes(mcIjiDBEND)
                     .Write(sendBytes, 0, sendBytes.Length)
                     .Close()
                     Exit While
-                  ElseIf strReceiveData = "000016" + ":" + "SQL_NEXT" + ";" Then
+                  ElseIf strReceiveData = mcIjiDBSQL_NEXT Then
                     ' SQL文要求の場合
                     If intSendMode = 0 Then
                       strReceiveData = ""
@@ -128,30 +128,30 @@ Public Class frmNewveIjiDB_Atamagaki
                       ' 副作用発現状況取得から抜けた場合
                       strReceiveData = ""
                       ' 送り
-                      sendBytes = System.Text.Encoding.Default.GetBytes("000012" + ":" + "NEXT" + ";")
+                      sendBytes = System.Text.Encoding.Default.GetBytes(mcIjiDBNEXT)
                       .Write(sendBytes, 0, sendBytes.Length)
                     End If
                     'Loop Continue
-                  ElseIf strReceiveData = "000015" + ":" + "SQL_ERR" + ";" Then
+                  ElseIf strReceiveData = mcIjiDBSQL_ERR Then
                     '送信したSQL文が誤りであったとき
                     strReceiveData = ""
                     MessageBox.Show("送信したSQL文が誤りです", "確認", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
-                    sendBytes = System.Text.Encoding.Default.GetBytes("000011" + ":" + "END" + ";")
+                    sendBytes = System.Text.Encoding.Default.GetBytes(mcIjiDBEND)
                     .Write(sendBytes, 0, sendBytes.Length)
                     .Close()
                     Exit While
-                  ElseIf strReceiveData = "000012" + ":" + "NEXT" + ";" Then
+                  ElseIf strReceiveData = mcIjiDBNEXT Then
                     ' 次への合図の場合
                     strReceiveData = ""
-                  ElseIf strReceiveData = "000015" + ":" + "SAK_INT" + ";" Then
+                  ElseIf strReceiveData = mcIjiDBSAK_INT Then
                     ' 所定外のレコードがあった場合
                     strReceiveData = ""
                     ' 送り
-                    sendBytes = System.Text.Encoding.Default.GetBytes("000012" + ":" + "NEXT" + ";")
+                    sendBytes = System.Text.Encoding.Default.GetBytes(mcIjiDBNEXT)
                     .Write(sendBytes, 0, sendBytes.Length)
                   ElseIf strReceiveData.Length <> 0 Then
                     'その他のデータが返ってきた場合
-                    sendBytes = System.Text.Encoding.Default.GetBytes("000011" + ":" + "END" + ";")
+                    sendBytes = System.Text.Encoding.Default.GetBytes(mcIjiDBEND)
                     .Write(sendBytes, 0, sendBytes.Length)
                     .Close()
                     MessageBox.Show("何らかのエラーが発生しました。" + strReceiveData, "確認", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
