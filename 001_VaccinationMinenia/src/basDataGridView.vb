@@ -43,7 +43,6 @@ Public Module basDataGridView
 
             WidthStream = New StreamReader(strFile, System.Text.Encoding.Default)
             WidthDeserializer = New XmlSerializer(GetType(ColWidths))
-            ColWidths = New ColWidths
             ColWidths = CType(WidthDeserializer.Deserialize(WidthStream), ColWidths)
             ' If the grid now has more columns than were saved, indexing past the arrays throws.
             ' The earlier columns stay applied and the function returns -1.
@@ -78,12 +77,10 @@ Public Module basDataGridView
         Dim WidthSerializer As XmlSerializer
         Dim ColWidths As ColWidths
 
-        Dim intRet As Integer
         Dim strFile As String
         Dim i As Integer
 
         SaveColInfo = 0
-        intRet = 0
 
         Try
             strFile = Get_AppPath2() & "\" & My.Application.Info.AssemblyName & "_" & objDgv.Parent.Name & "_" & objDgv.Name & ".xml"

@@ -36,13 +36,13 @@ Module basMINENIA
         strIniFile = Get_AppPath2() & "\" & Get_AppExeName2() & ".ini"
 
         ' 本体ＩＰアドレス取得
-        intRet = GetPrivateProfileString("MINENIA", "IPAddress", "", CType(SYS_KANRI_Cls, StringBuilder), SYS_KANRI_Cls.Capacity, strIniFile)
+        intRet = GetPrivateProfileString("MINENIA", "IPAddress", "", SYS_KANRI_Cls, SYS_KANRI_Cls.Capacity, strIniFile)
 
         ' A missing IPAddress key leaves the host empty.
         strHostAddress = SYS_KANRI_Cls.ToString()
 
         ' 本体ＰＯＲＴ取得
-        intRet = GetPrivateProfileString("MINENIA", "PortNumber", "9014", CType(SYS_KANRI_Cls, StringBuilder), SYS_KANRI_Cls.Capacity, strIniFile)
+        intRet = GetPrivateProfileString("MINENIA", "PortNumber", "9014", SYS_KANRI_Cls, SYS_KANRI_Cls.Capacity, strIniFile)
 
         ' This throws on a non-numeric PortNumber. Nothing here catches it, so the caller gets the
         ' exception rather than a nonzero return.

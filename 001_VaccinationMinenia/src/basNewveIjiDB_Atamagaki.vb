@@ -34,12 +34,10 @@ Module basNewveIjiDB_Atamagaki
         Dim w_sql2 As String
         Dim w_sql4 As String
         Dim strNew_AtamaDB As String
-        Dim found As Integer
 
         w_sql1 = ""
         w_sql2 = ""
         w_sql4 = ""
-        found = 0
 
         Create_SQL_Kanjya_ID = ""
         strNew_AtamaDB = ""
@@ -51,14 +49,12 @@ Module basNewveIjiDB_Atamagaki
 
             '検索SQL文作成
             w_sql1 = " FROM AtamaDB"
-            found = 0
 
             'SQL
             If Len(strWCode) <> 0 Then
                 ' Double quotes are removed so the key cannot close the quoted literal. An empty
                 ' key adds no WHERE clause.
                 w_sql2 = " WHERE  A0k_cd0 = """ & Replace(strWCode, """", "") & """"
-                found = 1
             End If
 
 
