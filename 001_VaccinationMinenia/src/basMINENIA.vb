@@ -24,11 +24,11 @@ Module basMINENIA
 
 
         ' The Win32 call fills this buffer, so it needs capacity rather than a String.
-        Dim SYS_KANRI_Cls = New StringBuilder     'ByVal変数のため
+        Dim objIniValue = New StringBuilder     'ByVal変数のため
 
         ' INI values longer than the buffer are cut off. One buffer serves both reads, and each
         ' call overwrites it.
-        SYS_KANRI_Cls.Capacity = 256
+        objIniValue.Capacity = 256
 
         '********************************************
         '	INIファイルパスを取得
@@ -36,17 +36,17 @@ Module basMINENIA
         strIniFile = Get_AppPath2() & "\" & Get_AppExeName2() & ".ini"
 
         ' 本体ＩＰアドレス取得
-        intRet = GetPrivateProfileString("MINENIA", "IPAddress", "", SYS_KANRI_Cls, SYS_KANRI_Cls.Capacity, strIniFile)
+        intRet = GetPrivateProfileString("MINENIA", "IPAddress", "", objIniValue, objIniValue.Capacity, strIniFile)
 
         ' A missing IPAddress key leaves the host empty.
-        strHostAddress = SYS_KANRI_Cls.ToString()
+        strHostAddress = objIniValue.ToString()
 
         ' 本体ＰＯＲＴ取得
-        intRet = GetPrivateProfileString("MINENIA", "PortNumber", "9014", SYS_KANRI_Cls, SYS_KANRI_Cls.Capacity, strIniFile)
+        intRet = GetPrivateProfileString("MINENIA", "PortNumber", "9014", objIniValue, objIniValue.Capacity, strIniFile)
 
         ' This throws on a non-numeric PortNumber. Nothing here catches it, so the caller gets the
         ' exception rather than a nonzero return.
-        intPortNumber = Integer.Parse(SYS_KANRI_Cls.ToString())
+        intPortNumber = Integer.Parse(objIniValue.ToString())
 
         Get_Sys_MINENIA = 0
 
